@@ -15,6 +15,8 @@ Public Class CollectTest
 
         mdPCInfo.GetInfoNetwork("Win32_NetworkAdapterConfiguration", sFileName)
         mdPCInfo.GetInfo("Win32_BaseBoard", New List(Of String) From {"Manufacturer", "Product", "Version"}, sFileName)
+        ' An empty class name writes nothing, not even a header.
+        mdPCInfo.GetInfo("", New List(Of String) From {"Name"}, sFileName)
 
         Dim lstEnc As New List(Of String)
         mdCommon.gf_TextFile_Open(sFileName, lstEnc)
