@@ -29,6 +29,7 @@ Public Class clsChiper
         ' calls must stay in this order.
         key = derive.GetBytes(keySize \ 8)
         iv = derive.GetBytes(blockSize \ 8)
+        derive.Dispose()
     End Sub
     ''' <summary> パスワードより文字列を暗号化します。  </summary>
     ''' <param name="sourceString"> 対象文字列を指定します。 </param>
@@ -56,6 +57,7 @@ Public Class clsChiper
         ' become 32, which is 44 Base64 characters.
         encBytes = encryptor.TransformFinalBlock(strBytes, 0, strBytes.Length)
         encryptor.Dispose()
+        Rijn.Dispose()
 
         ' バイト型配列を文字列に変換して返す
         Return Convert.ToBase64String(encBytes)
@@ -93,6 +95,7 @@ Public Class clsChiper
             Exit Try
         Finally
             decryptor.Dispose()
+            Rijn.Dispose()
         End Try
         Return Result
     End Function

@@ -13,47 +13,53 @@ Public Class frmMain
         Dim sFileName As String
         ' The name is PCInfo_ plus a 14-digit timestamp and .dat. It is relative, so the file is
         ' written in the current directory.
-        sFileName = "PCInfo_" & Format(Now, "yyyyMMddhhmmss") & ".dat"
+        sFileName = "PCInfo_" & Format(Now, "yyyyMMddHHmmss") & ".dat"
 
         Dim lst As List(Of String)
-        ' Every call appends, so the call order here is the order of sections in the file.
-        mdPCInfo.GetInfoNetwork("Win32_NetworkAdapterConfiguration", sFileName)
-        lst = New List(Of String)
+        Try
+            ' Every call appends, so the call order here is the order of sections in the file.
+            mdPCInfo.GetInfoNetwork("Win32_NetworkAdapterConfiguration", sFileName)
+            lst = New List(Of String)
 
-        'Win32_Processor Class
-        lst.Clear()
-        lst.Add("Name")
-        lst.Add("Description")
-        lst.Add("ProcessorId")
-        mdPCInfo.GetInfo("Win32_Processor", lst, sFileName)
+            'Win32_Processor Class
+            lst.Clear()
+            lst.Add("Name")
+            lst.Add("Description")
+            lst.Add("ProcessorId")
+            mdPCInfo.GetInfo("Win32_Processor", lst, sFileName)
 
-        'Win32_OperatingSystem Class 
-        lst.Clear()
-        lst.Add("Caption")
-        lst.Add("OSArchitecture")
-        lst.Add("Version")
-        lst.Add("BuildNumber")
-        lst.Add("OSLanguage")
-        lst.Add("CountryCode")
-        lst.Add("Locale")
-        lst.Add("CSName")
-        lst.Add("SerialNumber")
-        lst.Add("TotalVisibleMemorySize")
-        mdPCInfo.GetInfo("Win32_OperatingSystem", lst, sFileName)
+            'Win32_OperatingSystem Class 
+            lst.Clear()
+            lst.Add("Caption")
+            lst.Add("OSArchitecture")
+            lst.Add("Version")
+            lst.Add("BuildNumber")
+            lst.Add("OSLanguage")
+            lst.Add("CountryCode")
+            lst.Add("Locale")
+            lst.Add("CSName")
+            lst.Add("SerialNumber")
+            lst.Add("TotalVisibleMemorySize")
+            mdPCInfo.GetInfo("Win32_OperatingSystem", lst, sFileName)
 
-        'Win32_BaseBoard Class
-        lst.Clear()
-        lst.Add("Manufacturer")
-        lst.Add("Product")
-        lst.Add("Version")
-        mdPCInfo.GetInfo("Win32_BaseBoard", lst, sFileName)
+            'Win32_BaseBoard Class
+            lst.Clear()
+            lst.Add("Manufacturer")
+            lst.Add("Product")
+            lst.Add("Version")
+            mdPCInfo.GetInfo("Win32_BaseBoard", lst, sFileName)
 
-        'Win32_ComputerSystemProduct Class
-        lst.Clear()
-        lst.Add("Vendor")
-        lst.Add("Name")
-        lst.Add("UUID")
-        mdPCInfo.GetInfo("Win32_ComputerSystemProduct", lst, sFileName)
+            'Win32_ComputerSystemProduct Class
+            lst.Clear()
+            lst.Add("Vendor")
+            lst.Add("Name")
+            lst.Add("UUID")
+            mdPCInfo.GetInfo("Win32_ComputerSystemProduct", lst, sFileName)
+        Catch ex As System.IO.IOException
+            sMsg = "ファイルを作成できませんでした。" & vbCrLf & "[" & sFileName & "]"
+            MessageBox.Show(sMsg, "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
+        End Try
 
 
         sMsg = "処理を終了しました。"
@@ -75,17 +81,17 @@ Public Class frmMain
         End If
         If sFileName = "" Then Exit Sub
         Try
-            gf_TextFile_Open(sFileName, lstEnc)
+            If Not gf_TextFile_Open(sFileName, lstEnc) Then Exit Sub
             For i As Integer = 0 To lstEnc.Count - 1
                 ' Each line is decrypted on its own, and a line that fails becomes an empty line.
                 lstDec.Add(clsChiper.DecryptString(lstEnc(i), clsChiper.C_CIPHER_KEY))
             Next
             Dim sNewFile As String
-            ' The output sits beside the input, e.g. a.dat becomes a_dec.dat. Saving appends, so
-            ' decrypting the same file twice doubles its content.
+            ' The output sits beside the input, e.g. a.dat becomes a_dec.dat. The first line replaces
+            ' an earlier output, and a line that can't be written ends the job without a message.
             sNewFile = System.IO.Path.GetDirectoryName(sFileName) & "\" & System.IO.Path.GetFileNameWithoutExtension(sFileName) & "_dec.dat"
             For i As Integer = 0 To lstDec.Count - 1
-                mdCommon.gf_TextFile_Save(sNewFile, lstDec(i), True)
+                If Not mdCommon.gf_TextFile_Save(sNewFile, lstDec(i), i > 0) Then Exit Sub
             Next
 
             Dim sMsg As String = "処理を終了しました。：" & sNewFile

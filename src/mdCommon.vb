@@ -3,9 +3,11 @@ Module mdCommon
     ' 情報を暗号化してファイルに追記する
     Public Sub InfoOut(sInfo As String, sFileName As String)
         ' Each item is encrypted separately, so the file holds one Base64 line per item and can be
-        ' decrypted line by line.
+        ' decrypted line by line. A line that can't be written raises an IOException.
         Dim sEnc As String = clsChiper.EncryptString(sInfo, clsChiper.C_CIPHER_KEY)
-        gf_TextFile_Save(sFileName, sEnc, True)
+        If Not gf_TextFile_Save(sFileName, sEnc, True) Then
+            Throw New System.IO.IOException(sFileName)
+        End If
     End Sub
 
     ' テキストファイルに1行書き込む
@@ -42,7 +44,7 @@ Module mdCommon
             End While
             sr.Close()
         Catch ex As Exception
-
+            Return bRet
         End Try
         bRet = True
         Return bRet

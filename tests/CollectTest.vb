@@ -33,6 +33,9 @@ Public Class CollectTest
             "WAN Miniport", "Disabled",
             "----------Win32_BaseBoard----------",
             "Manufacturer" & vbTab & "Dell Inc.", "Product" & vbTab & "0J37VM", "Version" & vbTab}, lstDec)
+        ' A file that can't be written, here in a folder that doesn't exist, is an error.
+        Dim sUnwritable As String = IO.Path.Combine(sFileName & "_missing", "PCInfo.dat")
+        Assert.Throws(Of IO.IOException)(Sub() mdPCInfo.GetInfo("Win32_BaseBoard", New List(Of String) From {"Product"}, sUnwritable))
         IO.File.Delete(sDataFile)
         IO.File.Delete(sFileName)
     End Sub
