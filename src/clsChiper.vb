@@ -41,7 +41,7 @@ Public Class clsChiper
         ' An empty sKey keeps the key and IV derived last.
         If sKey <> "" Then
             ' パスワードから共通鍵を生成する
-            GenerateKeyFromPassword(sKey, 256, key, 128, iv)
+            GenerateKeyFromPassword(sKey, Rijn.KeySize, key, Rijn.BlockSize, iv)
         End If
         ' 取り出したキーと初期化ベクタを設定する
         Rijn.Key = key
@@ -73,7 +73,7 @@ Public Class clsChiper
         Dim Rijn As New RijndaelManaged()
         If sKey <> "" Then
             ' パスワードから共通鍵を生成する
-            GenerateKeyFromPassword(sKey, 256, key, 128, iv)
+            GenerateKeyFromPassword(sKey, Rijn.KeySize, key, Rijn.BlockSize, iv)
         End If
         ' 取り出したキーと初期化ベクタを設定する
         Rijn.Key = key
