@@ -9,17 +9,15 @@ Public Class clsChiper
     Public Const C_CIPHER_KEY As String = "<CIPHER_KEY_PLACEHOLDER>"
 
     ' キーと初期化ベクトル
+    ' These are shared, so a call made with an empty key reuses the values derived by an earlier
+    ' call.
     Private Shared key As Byte()
-    ''' <summary>
-    ''' These are shared, so a call made with an empty key reuses the values derived by an earlier
-    ''' call.
-    ''' </summary>
     Private Shared iv As Byte()
     ' パスワードから共通鍵を生成する
     Private Shared Sub GenerateKeyFromPassword(ByVal password As String, ByVal keySize As Integer, ByRef key As Byte(), ByVal blockSize As Integer, ByRef iv As Byte())
         ' saltは必ず8バイト以上。実際のアプリケーションでは要注意
         Dim salt As Byte() = Encoding.UTF8.GetBytes("saltは必ず8バイト以上")
-        ' パスワードからキーと初期化ベクタを作り出すに作り出す
+        ' パスワードからキーと初期化ベクタを作り出す
         ' 計算に時間のかかるように、ループ回数を指定できる
         Dim derive As New Rfc2898DeriveBytes(password, salt)
         ' The same password and iteration count always give the same key and IV, so changing
